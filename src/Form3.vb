@@ -42,6 +42,8 @@ Public Class Form3
         Next
         'Get Active Theme
         formTheme = activeThemeIndex
+        ' The property defaultThemeIndex hides AppState's field of the same name here.
+        defaultIndex = AppState.defaultThemeIndex
         ' activeThemeIndex must be a valid index into appThemes, and appThemes must not be empty,
         ' or this throws.
         updateFormColors(formThemeList(formTheme).palette)
@@ -151,6 +153,13 @@ Public Class Form3
                 ListBox1.Items.RemoveAt(selectedIndex)
                 formThemeList.RemoveAt(selectedIndex)
                 formTheme = ListBox1.SelectedIndex
+                ' The default keeps naming its theme; when that theme is the one deleted, the
+                ' neighbour now selected becomes the default.
+                If defaultIndex > selectedIndex Then
+                    defaultIndex -= 1
+                ElseIf defaultIndex = selectedIndex Then
+                    defaultIndex = formTheme
+                End If
             End If
         Else
             MsgBox("You must have at least one theme")
@@ -160,7 +169,7 @@ Public Class Form3
     End Sub
 
     Private Sub setDefaultButton_Click(sender As Object, e As EventArgs) Handles setDefaultButton.Click
-        ' Nothing else sets defaultIndex, so it stays 0 until this button is clicked.
+        ' defaultIndex starts from the saved default, and Delete moves it with the list.
         defaultIndex = ListBox1.SelectedIndex
     End Sub
 
