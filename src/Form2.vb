@@ -15,8 +15,10 @@ Public Class Form2
     WithEvents myKeyboardTimer As New System.Windows.Forms.Timer
     WithEvents myHeartbeatTimer As New System.Windows.Forms.Timer
     WithEvents myClockCheckTimer As New System.Windows.Forms.Timer
-    Dim messageControl As String
-    Dim messageText As String
+    ' Empty, not Nothing, so that an EOT that comes before any SOH or STX, as when a running
+    ' console is joined mid-message, is ignored by processUpdate.
+    Dim messageControl As String = ""
+    Dim messageText As String = ""
     Dim inControl As Boolean = False
     Dim inText As Boolean = False
     Dim writer As BinaryWriter
@@ -604,6 +606,9 @@ Public Class Form2
         lc.Location = lcn
         lc.Size = sz
         lc.Font = New Font(lc.Font.Name, fontScale * sz.Height, lc.Font.Style, GraphicsUnit.Pixel)
+        ' Mono draws no text in a label that is not taller than one line of its font, as with the
+        ' clock's scale of 1.0, so such a font is scaled down until a line fits.
+        If lc.Font.Height >= sz.Height Then lc.Font = New Font(lc.Font.Name, lc.Font.Size * (sz.Height - 1) / lc.Font.Height, lc.Font.Style, GraphicsUnit.Pixel)
         lc.TextAlign = al
         lc.AutoSize = False
         lc.AutoEllipsis = True
@@ -777,8 +782,9 @@ Public Class Form2
         processUpdate("0040100009", "Bbbb Ssssss 999 Mmmmmm Rrrrrry")
         processUpdate("0040100000", "00:00.0")
 
+        ' Each row keeps the fixed columns, so the mark stays five characters: TEAM1 to TEAM9, TEA10.
         For temp = 1 To numLines
-            processUpdate("0040100" & (186 + temp * 36).ToString("000"), "Abcdefghi, ZyxwTEAM" & temp.ToString & temp.ToString.PadLeft(2) & temp.ToString.PadLeft(3) & " 00:00.00")
+            processUpdate("0040100" & (186 + temp * 36).ToString("000"), "Abcdefghi, Zyxw" & "TEAM".Substring(0, 5 - temp.ToString.Length) & temp.ToString & temp.ToString.PadLeft(2) & temp.ToString.PadLeft(3) & " 00:00.00")
             processUpdate("004010" & (1091 + temp * 9).ToString("0000"), "0:00.00")
         Next
 
