@@ -2,22 +2,10 @@ Imports Newtonsoft.Json
 Imports SkyBoard.My
 
 Public Class StartTests
-    <SetUp>
-    Public Sub FirstRun()
-        UI.FirstRun()
-    End Sub
-
-    <TearDown>
-    Public Sub CloseForms()
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            f.Close()
-        Next
-    End Sub
+    Inherits FormsTest
 
     <Test>
     Public Sub FirstRunShowsBuiltInThemesAndSavedChoicesComeBack()
-        Dim launch As New Form1
-        launch.Show()
         Assert.AreEqual({"Red/White", "Blue/Gold", "Black/White", "Dark", "White/Black"}, AppState.appThemes.Select(Function(t) t.name).ToArray())
         Assert.AreEqual(Color.White, launch.hdrSample.BackColor)
         Assert.AreEqual(Color.Firebrick, launch.hdrSample.ForeColor)

@@ -2,19 +2,7 @@ Imports Newtonsoft.Json
 Imports SkyBoard.My
 
 Public Class ThemeEditorTests
-    Private launch As Form1
-
-    <SetUp>
-    Public Sub OpenLaunchWindow()
-        UI.FirstRun()
-        launch = New Form1
-        launch.Show()
-    End Sub
-
-    <TearDown>
-    Public Sub CloseLaunchWindow()
-        launch.Close()
-    End Sub
+    Inherits FormsTest
 
     Private Function ColorButtons(editor As Form) As Button()
         Return {"hdrBGbtn", "hdrFGbtn", "oBGbtn", "oFGbtn", "eBGbtn", "eFGbtn", "ftrBGbtn", "ftrFGbtn"}.

@@ -11,19 +11,6 @@ Friend Module UI
     ''' <summary>The text of every message box answered so far.</summary>
     Friend ReadOnly messages As New List(Of String)
 
-    ''' <summary>
-    ''' Settings as on a first run. (Mono's Reset reloads the values saved before.)
-    ''' </summary>
-    Friend Sub FirstRun()
-        With Global.SkyBoard.My.MySettings.Default
-            .themes = ""
-            .defaultThemeIndex = 0
-            .lines = 0
-            .channel = ""
-            .requestor = ""
-        End With
-    End Sub
-
     ''' <summary>Pumps messages until the condition holds, or fails the test.</summary>
     Friend Sub WaitFor(condition As Func(Of Boolean), Optional seconds As Double = 10)
         Dim deadline As DateTime = DateTime.UtcNow.AddSeconds(seconds)
@@ -77,6 +64,10 @@ Friend Module UI
         Return steps.Count = 0
     End Function
 
+    Friend Sub ForgetSteps()
+        steps.Clear()
+    End Sub
+
     Friend Sub Click(parent As Control, text As String)
         Dim button As Control = FindButton(parent, text)
         If button Is Nothing Then Assert.Fail("No button " & text)
@@ -118,3 +109,32 @@ Friend Module UI
         Next
     End Sub
 End Module
+
+''' <summary>
+''' Each test starts from the launch window as on a first run, and leaves no window or answer behind.
+''' </summary>
+Public MustInherit Class FormsTest
+    Protected launch As Form1
+
+    <SetUp>
+    Public Sub FirstRunLaunchWindow()
+        ' Mono's Reset reloads the values saved before, so each is set back by hand.
+        With Global.SkyBoard.My.MySettings.Default
+            .themes = ""
+            .defaultThemeIndex = 0
+            .lines = 0
+            .channel = ""
+            .requestor = ""
+        End With
+        launch = New Form1
+        launch.Show()
+    End Sub
+
+    <TearDown>
+    Public Sub CloseWindows()
+        UI.ForgetSteps()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Close()
+        Next
+    End Sub
+End Class
