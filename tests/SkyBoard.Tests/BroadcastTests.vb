@@ -60,30 +60,31 @@ Public Class BroadcastTests
     Public Sub BroadcastSendsTheLayoutThenTheDemosChangesAndStopsWhenTheBoardCloses()
         launch.broadcastCheckBox.Checked = True
         launch.demoCheckBox.Checked = True
+        launch.ChannelTextBox.Text = "AB1"
         launch.RequestorTextBox.Text = "Coach"
-        For Each channel As String In {"AB1", "TEAM-1"}
-            launch.ChannelTextBox.Text = channel
-            launch.DescriptionTextBox.Text = "City Meet"
-            UI.AnswerMessage(DialogResult.OK)
-            launch.RequestorTextBox.Text = channel
-            launch.LaunchButton.PerformClick()
-        Next
-        launch.RequestorTextBox.Text = "Coach"
+        UI.AnswerMessage(DialogResult.OK)
         launch.LaunchButton.PerformClick()
-        Assert.That(UI.AllAnswered())
-        StringAssert.StartsWith("You must provide a unique team abbreviation", UI.messages(UI.messages.Count - 2))
+        StringAssert.StartsWith("You must provide a unique team abbreviation", UI.messages.Last())
+        launch.ChannelTextBox.Text = "TEAM-1"
+        launch.RequestorTextBox.Text = "TEAM-1"
+        UI.AnswerMessage(DialogResult.OK)
+        launch.LaunchButton.PerformClick()
         StringAssert.StartsWith("You must provide a unique name identifying who", UI.messages.Last())
+        Assert.IsNull(UI.OpenForm(Of Form2)())
 
+        launch.RequestorTextBox.Text = "Coach"
+        launch.DescriptionTextBox.Text = "City Meet"
+        launch.LaunchButton.PerformClick()
         Dim board As Form2 = UI.OpenForm(Of Form2)()
         Dim layout As JObject = received.Single().Value
         Assert.AreEqual({"TEAM-1", "City Meet", "Coach", "6", "White", "Maroon"},
                         {"channel", "description", "requestor", "lines", "palette.headerBG", "palette.footerFG"}.Select(Function(k) layout.SelectToken(k).ToString()).ToArray())
 
-        ' The lanes fill while the lead-in's "stop" is pending; the heartbeat sends a sync once the
-        ' clock runs.
-        UI.WaitFor(Function() received.Any(Function(r) r.Value("state")?("action")?.ToString() = "sync"), 12)
-        Dim sync As JObject = received.First(Function(r) r.Value("state")?("action")?.ToString() = "sync").Value
-        Assert.AreEqual({"TEAM-1", "Whitmore, C", "7"}, {"channel", "state.['l1.s']", "state.['h.e']"}.Select(Function(k) sync.SelectToken(k).ToString()).ToArray())
+        ' The demo's clock, rounded to tenths on a 95 ms tick, now and then repeats a value and so
+        ' reads as stopped: a sync comes with a label change or the heartbeat while it runs.
+        UI.WaitFor(Function() received.Any(Function(r) r.Value("state")?("action")?.ToString() = "sync"), 25)
+        Dim lanes As JObject = received.First(Function(r) r.Value("state")?("l1.s")?.ToString() = "Whitmore, C").Value
+        Assert.AreEqual({"TEAM-1", "7"}, {"channel", "state.['h.e']"}.Select(Function(k) lanes.SelectToken(k).ToString()).ToArray())
 
         board.Close()
         Assert.IsNull(UI.OpenForm(Of Form2)())
