@@ -62,15 +62,10 @@ Public Class BroadcastTests
         launch.demoCheckBox.Checked = True
         launch.ChannelTextBox.Text = "AB1"
         launch.RequestorTextBox.Text = "Coach"
-        UI.AnswerMessage(DialogResult.OK)
-        launch.LaunchButton.PerformClick()
-        StringAssert.StartsWith("You must provide a unique team abbreviation", UI.messages.Last())
+        StringAssert.StartsWith("You must provide a unique team abbreviation", LaunchRefused())
         launch.ChannelTextBox.Text = "TEAM-1"
         launch.RequestorTextBox.Text = "TEAM-1"
-        UI.AnswerMessage(DialogResult.OK)
-        launch.LaunchButton.PerformClick()
-        StringAssert.StartsWith("You must provide a unique name identifying who", UI.messages.Last())
-        Assert.IsNull(UI.OpenForm(Of Form2)())
+        StringAssert.StartsWith("You must provide a unique name identifying who", LaunchRefused())
 
         launch.RequestorTextBox.Text = "Coach"
         launch.DescriptionTextBox.Text = "City Meet"

@@ -106,10 +106,7 @@ Public Class SerialTests
         launch.ListBox1.SelectedItem = "/dev/ttyUSB0"
         launch.passthroughCheckBox.Checked = True
         launch.ListBox2.SelectedItem = "/dev/ttyUSB0"
-        UI.AnswerMessage(DialogResult.OK)
-        launch.LaunchButton.PerformClick()
-        Assert.AreEqual("You must select different COM ports for console input and RTD/Display output", UI.messages.Last())
-        Assert.IsNull(UI.OpenForm(Of Form2)())
+        Assert.AreEqual("You must select different COM ports for console input and RTD/Display output", LaunchRefused())
 
         launch.ListBox2.SelectedItem = "/dev/ttyUSB1"
         launch.LaunchButton.PerformClick()

@@ -130,6 +130,14 @@ Public MustInherit Class FormsTest
         launch.Show()
     End Sub
 
+    ''' <summary>Clicks Launch, answers the message that refuses it, and returns its text.</summary>
+    Protected Function LaunchRefused() As String
+        UI.AnswerMessage(DialogResult.OK)
+        launch.LaunchButton.PerformClick()
+        Assert.IsNull(UI.OpenForm(Of Form2)())
+        Return UI.messages.Last()
+    End Function
+
     <TearDown>
     Public Sub CloseWindows()
         UI.ForgetSteps()
