@@ -143,14 +143,18 @@ Public Class Form3
         If ListBox1.Items.Count > 1 Then
             If MessageBox.Show("Are you sure you want to delete theme """ + ListBox1.SelectedItem + """", "Delete Theme", MessageBoxButtons.YesNo) = DialogResult.Yes Then
                 ' The selection moves to a neighbour before removal so the preview shows a theme
-                ' that survives. For example, deleting item 0 of 3 selects 1, and after RemoveAt
-                ' that item is index 0.
+                ' that survives. The removal may move or clear the selection, so events are
+                ' suspended and the neighbour is selected again by its new index: deleting item 0
+                ' of 3 selects 1, and after RemoveAt that item is index 0.
                 If selectedIndex = 0 Then
                     ListBox1.SelectedIndex = selectedIndex + 1
                 Else
                     ListBox1.SelectedIndex = selectedIndex - 1
                 End If
+                suspendEvents = True
                 ListBox1.Items.RemoveAt(selectedIndex)
+                ListBox1.SelectedIndex = Math.Max(selectedIndex - 1, 0)
+                suspendEvents = False
                 formThemeList.RemoveAt(selectedIndex)
                 formTheme = ListBox1.SelectedIndex
                 ' The default keeps naming its theme; when that theme is the one deleted, the

@@ -75,9 +75,8 @@ Public Class BroadcastTests
         Assert.AreEqual({"TEAM-1", "City Meet", "Coach", "6", "White", "Maroon"},
                         {"channel", "description", "requestor", "lines", "palette.headerBG", "palette.footerFG"}.Select(Function(k) layout.SelectToken(k).ToString()).ToArray())
 
-        ' The demo's clock, rounded to tenths on a 95 ms tick, now and then repeats a value and so
-        ' reads as stopped: a sync comes with a label change or the heartbeat while it runs.
-        UI.WaitFor(Function() received.Any(Function(r) r.Value("state")?("action")?.ToString() = "sync"), 25)
+        ' The lane labels go out in a state post with whichever action is pending.
+        UI.WaitFor(Function() received.Any(Function(r) r.Value("state")?("l1.s")?.ToString() = "Whitmore, C"), 25)
         Dim lanes As JObject = received.First(Function(r) r.Value("state")?("l1.s")?.ToString() = "Whitmore, C").Value
         Assert.AreEqual({"TEAM-1", "7"}, {"channel", "state.['h.e']"}.Select(Function(k) lanes.SelectToken(k).ToString()).ToArray())
 

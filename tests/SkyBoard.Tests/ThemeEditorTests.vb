@@ -15,6 +15,7 @@ Public Class ThemeEditorTests
 
     <Test>
     Public Sub ApplySavesEditedThemesAndTheDefaultThatNamesTheSameTheme()
+        Dim afterDelete As Object() = Nothing
         UI.WhenShown("SkyBoard Themes",
             Sub(editor)
                 Dim list As ListBox = CType(editor.Controls("ListBox1"), ListBox)
@@ -31,10 +32,13 @@ Public Class ThemeEditorTests
                 list.SelectedIndex = 0
                 UI.AnswerMessage(DialogResult.Yes)
                 UI.Click(editor, "Delete")
+                afterDelete = {list.SelectedItem, editor.Controls.Find("hdrSample", True)(0).BackColor.ToArgb()}
                 list.SelectedIndex = 4
                 UI.Click(editor, "Apply")
             End Sub)
         launch.setColorsButton.PerformClick()
+        ' The theme that followed the deleted first one is selected and shown.
+        Assert.AreEqual({"Blue/Gold", Color.DarkBlue.ToArgb()}, afterDelete)
 
         Dim saved As List(Of Theme) = JsonConvert.DeserializeObject(Of List(Of Theme))(MySettings.Default.themes)
         Assert.AreEqual({"Blue/Gold", "Black/White", "Night", "White/Black", "Mine"}, saved.Select(Function(t) t.name).ToArray())
@@ -53,15 +57,26 @@ Public Class ThemeEditorTests
         launch = New Form1
         launch.Show()
         Dim before As Color() = Colors(AppState.appThemes(0).palette)
+        Dim lastLeft As Object = Nothing
 
         UI.WhenShown("SkyBoard Themes",
             Sub(editor)
-                CType(editor.Controls("ListBox1"), ListBox).SelectedIndex = 0
+                Dim list As ListBox = CType(editor.Controls("ListBox1"), ListBox)
+                list.SelectedIndex = 0
                 UI.AnswerColor(5)
                 ColorButtons(editor)(0).PerformClick()
+                ' Deleting the first theme until one is left, the last time the first of two.
+                For i As Integer = 1 To 4
+                    list.SelectedIndex = 0
+                    UI.AnswerMessage(DialogResult.Yes)
+                    UI.Click(editor, "Delete")
+                Next
+                lastLeft = list.SelectedItem
                 UI.Click(editor, "Cancel")
             End Sub)
         launch.setColorsButton.PerformClick()
+        Assert.AreEqual("White/Black", lastLeft)
+        Assert.AreEqual(5, AppState.appThemes.Count)
         Assert.AreEqual(before, Colors(AppState.appThemes(0).palette))
         Assert.AreEqual("", MySettings.Default.themes)
 

@@ -10,6 +10,8 @@ Friend Module UI
     Private WithEvents answerTimer As New Timer With {.Interval = 50}
     ''' <summary>The text of every message box answered so far.</summary>
     Friend ReadOnly messages As New List(Of String)
+    ''' <summary>What the program threw while a step ran.</summary>
+    Friend ReadOnly thrown As New List(Of Exception)
 
     ''' <summary>Pumps messages until the condition holds, or fails the test.</summary>
     Friend Sub WaitFor(condition As Func(Of Boolean), Optional seconds As Double = 10)
@@ -102,8 +104,16 @@ Friend Module UI
         For Each f As Form In forms
             If f.Visible AndAlso (f.Text = steps.Peek().Key OrElse f.GetType().Name = steps.Peek().Key) Then
                 ' Run outside the tick, so that a modal window the action opens gets a loop that
-                ' this timer can tick in.
-                f.BeginInvoke(steps.Dequeue().Value, f)
+                ' this timer can tick in. A step that throws closes its window, so the test goes on.
+                Dim act As Action(Of Form) = steps.Dequeue().Value
+                f.BeginInvoke(New Action(Sub()
+                                             Try
+                                                 act(f)
+                                             Catch ex As Exception
+                                                 thrown.Add(ex)
+                                                 f.Close()
+                                             End Try
+                                         End Sub))
                 Return
             End If
         Next
@@ -144,5 +154,8 @@ Public MustInherit Class FormsTest
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             f.Close()
         Next
+        Dim errors As String() = UI.thrown.Select(Function(ex) ex.ToString()).ToArray()
+        UI.thrown.Clear()
+        Assert.IsEmpty(errors, "Thrown while a step ran")
     End Sub
 End Class
