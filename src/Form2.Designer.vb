@@ -6,10 +6,12 @@ Partial Class Form2
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
-            If disposing AndAlso components IsNot Nothing Then
-                postTimer.Dispose()
-                writer.Dispose()
-                components.Dispose()
+            ' components is never created, and the timer and writer exist only with broadcast and
+            ' logging, so each is disposed only when it is there.
+            If disposing Then
+                If postTimer IsNot Nothing Then postTimer.Dispose()
+                If writer IsNot Nothing Then writer.Dispose()
+                If components IsNot Nothing Then components.Dispose()
             End If
         Finally
             MyBase.Dispose(disposing)

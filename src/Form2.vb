@@ -99,6 +99,8 @@ Public Class Form2
                     displayComPort = My.Computer.Ports.OpenSerialPort(AppState.displayComPortName, 19200, Parity.None, 8)
                 Catch ex As Exception
                     MsgBox("Error opening output RTD/Display COM port. " & ex.Message)
+                    ' Closed skips its cleanup after an early exit, so the console port is closed here.
+                    consoleComPort.Close()
                     Me.Close()
                     Exit Sub
                 End Try
@@ -352,6 +354,8 @@ Public Class Form2
                 Case SOH
                     inControl = True
                     messageControl = ""
+                    ' A message with no text part carries an empty text, not the last message's.
+                    messageText = ""
                 Case STX
                     inControl = False
                     inText = True
@@ -476,7 +480,7 @@ Public Class Form2
                     updateLabel("h", "e", message.Trim)
                 End If
             Case "0103"   ' official name
-                updateLabel("h", "h", message.Trim)
+                updateLabel("h", "f", message.Trim)
             Case "0222", "0258", "0294", "0330", "0366", "0402", "0438", "0474", "0510", "0546"
                 n = CType(c, UInteger) + 1
                 ' Lane blocks repeat every 36 codes. For "0222", n = 223, and (223 - 187) / 36 =

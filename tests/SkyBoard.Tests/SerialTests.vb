@@ -87,14 +87,18 @@ Public Class SerialTests
         console.Write(heat, 0, 6)
         UI.Pump(0.3)
         console.Write(heat, 6, heat.Length - 6)
-        For Each message As Byte() In {Frame("0009", "Girls 50 Free"), Frame("0000", "28.1"),
+        ' The official name follows the event into the header's name label; lane 1's unofficial
+        ' time comes with no text part and stays blank.
+        For Each message As Byte() In {Frame("0009", "Girls 50 Free"), Frame("0103", "Girls 50 Yard Freestyle"), Frame("0000", "28.1"),
                                        Frame("0330", "Dunn, Maya     SCE   4  1    28.14"), Frame("1127", "28.14"),
+                                       Encoding.ASCII.GetBytes(ChrW(1) & "0040101100" & ChrW(4)),
                                        Frame("0968", "      13      14      14      15")}
             Send(console, message)
         Next
 
         UI.WaitFor(Function() UI.BoardText(board, "f", "s4") = "15")
-        Assert.AreEqual({"3", "2", "Girls 50 Free", "28.1"}, {"e", "h", "f", "t"}.Select(Function(l) UI.BoardText(board, "h", l)).ToArray())
+        Assert.AreEqual({"3", "2", "Girls 50 Yard Freestyle", "28.1"}, {"e", "h", "f", "t"}.Select(Function(l) UI.BoardText(board, "h", l)).ToArray())
+        Assert.AreEqual("", UI.BoardText(board, "l1", "u"))
         Assert.AreEqual({"Dunn, M", "SCE", "4", "1", "28.14", "28.14"}, {"s", "m", "l", "p", "t", "u"}.Select(Function(l) UI.BoardText(board, "l4", l)).ToArray())
         Assert.AreEqual({"13", "14", "14"}, {"s1", "s2", "s3"}.Select(Function(l) UI.BoardText(board, "f", l)).ToArray())
         Assert.IsEmpty(UI.messages.Where(Function(m) m.StartsWith("Unexpected")))

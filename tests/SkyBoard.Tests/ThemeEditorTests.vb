@@ -84,5 +84,17 @@ Public Class ThemeEditorTests
         UI.WhenShown("SkyBoard Themes", Sub(editor) UI.Click(editor, "Apply"))
         launch.setColorsButton.PerformClick()
         Assert.AreEqual(3, MySettings.Default.defaultThemeIndex)
+
+        ' Deleting the default when it is last makes the theme before it the default.
+        UI.WhenShown("SkyBoard Themes",
+            Sub(editor)
+                CType(editor.Controls("ListBox1"), ListBox).SelectedIndex = 4
+                UI.Click(editor, "Set Default")
+                UI.AnswerMessage(DialogResult.Yes)
+                UI.Click(editor, "Delete")
+                UI.Click(editor, "Apply")
+            End Sub)
+        launch.setColorsButton.PerformClick()
+        Assert.AreEqual({4, 3}, {AppState.appThemes.Count, MySettings.Default.defaultThemeIndex})
     End Sub
 End Class
