@@ -72,7 +72,6 @@ Public Class Form2
 
     End Sub
     Private Sub Form2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim WA As Integer
         RTD = False                             'Usually, data from an RTD (Real Time Display)
         ' computer will be passed into the program through a COM port
         initialized = False
@@ -129,9 +128,8 @@ Public Class Form2
             If Not p.postLayout(numLines, formPalette) Then
                 broadcast = False
             Else
-                WA = broadcastInterval
                 ' The callback first fires after 1 s and then every 1 s, on a thread-pool thread.
-                postTimer = New Threading.Timer(AddressOf p.postState, p, WA, WA)
+                postTimer = New Threading.Timer(AddressOf p.postState, p, broadcastInterval, broadcastInterval)
                 myHeartbeatTimer.Interval = myHeartbeatTimerInterval
                 myHeartbeatTimer.Start()
                 myClockCheckTimer.Interval = myClockCheckTimerInterval
